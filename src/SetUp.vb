@@ -54,9 +54,9 @@ Public Class SetUp
         Appl.SqlPass = Space(12)
         ' The backslash is added only when the folder does not already end in one, as at a drive
         ' root like "D:\". The same expression builds every path below.
-        If Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
+        If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
             On Error GoTo ErrFile
-            FileOpen(1, My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt", OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
+            FileOpen(1, My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt", OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
             If LOF(1) = 0 Then GoTo FClos
             ' Offsets are 1-based bytes. Boolean and Short take 2 bytes, Date 8 and Byte 1, so
             ' SerialNo spans 1 to 11 and SqlPass spans 63 to 74.
@@ -87,8 +87,8 @@ FClos:      On Error GoTo 0
         On Error GoTo ErrTra
         ' The hit bands start at 60, 84, 108 and 132, which are 24 apart like the label rows.
         If X >= 3 And X <= 3 + Lbl0.Width And Y >= 4 * 15 And Y <= 4 * 15 + Lbl0.Height Then
-            If Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe") <> "" Then
-                Shell(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe", AppWinStyle.NormalFocus)
+            If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe") <> "" Then
+                Shell(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe", AppWinStyle.NormalFocus)
             Else
                 MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
             End If
@@ -97,18 +97,18 @@ FClos:      On Error GoTo 0
             ' SQL Server install is refused.
             If Appl.AccSql = 0 Then
                 MsgBox("Δεν χρειάζεται αυτή η εγκατάσταση.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
-            ElseIf Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe") <> "" Then
+            ElseIf Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe") <> "" Then
                 ' Both prompts must be answered Yes before the SQL Server installer starts.
                 If MsgBox("Αν έχετε ήδη εγκατεστημένο τον Microsoft SQL Server, δεν χρειάζεται να τον εγκαταστήσετε ξανά." & vbCrLf & "Να εγκατασταθεί ο Microsoft SQL Server;", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "ΠΡΟΣΟΧΗ") = MsgBoxResult.Yes Then
                     If MsgBox("Ο Microsoft SQL Server θα εγκατασταθεί στον τρέχοντα σκληρό δίσκο." & vbCrLf & "Είναι ο τρέχων υπολογιστής ο server του δικτύου;", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "ΠΡΟΣΟΧΗ") = MsgBoxResult.Yes Then
-                        Shell(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe", AppWinStyle.NormalFocus)
+                        Shell(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe", AppWinStyle.NormalFocus)
                     End If
                 End If
             Else
                 MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
             End If
         ElseIf X >= 3 And X <= 3 + Lbl2.Width And Y >= 108 And Y <= 108 + Lbl0.Height Then
-            If Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
+            If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
                 CopyFile()
             Else
                 MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
@@ -130,7 +130,7 @@ ErrTra:
         SaveDlg.InitialDirectory = "C:\Entw\"
         ' Cancelling the dialog copies nothing.
         If SaveDlg.ShowDialog() <> DialogResult.OK Then GoTo CopyExi
-        FileCopy(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.bt", SaveDlg.FileName)
+        FileCopy(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.bt", SaveDlg.FileName)
         ' This clears attributes such as read-only that the copy may carry over from the disc.
         SetAttr(SaveDlg.FileName, FileAttribute.Normal)
         GoTo CopyExi
@@ -166,25 +166,25 @@ CopyExi:
         On Error GoTo ErrTra
         Select Case Index
             Case 0
-                If Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe") <> "" Then
-                    Shell(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe", AppWinStyle.NormalFocus)
+                If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe") <> "" Then
+                    Shell(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe", AppWinStyle.NormalFocus)
                 Else
                     MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
                 End If
             Case 1
                 If Appl.AccSql = 0 Then
                     MsgBox("Δεν χρειάζεται αυτή η εγκατάσταση.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
-                ElseIf Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe") <> "" Then
+                ElseIf Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe") <> "" Then
                     If MsgBox("Αν έχετε ήδη εγκατεστημένο τον Microsoft SQL Server, δεν χρειάζεται να τον εγκαταστήσετε ξανά." & vbCrLf & "Να εγκατασταθεί ο Microsoft SQL Server;", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "ΠΡΟΣΟΧΗ") = MsgBoxResult.Yes Then
                         If MsgBox("Ο Microsoft SQL Server θα εγκατασταθεί στον τρέχοντα σκληρό δίσκο." & vbCrLf & "Είναι ο τρέχων υπολογιστής ο server του δικτύου;", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "ΠΡΟΣΟΧΗ") = MsgBoxResult.Yes Then
-                            Shell(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe", AppWinStyle.NormalFocus)
+                            Shell(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Msde\SetUp.exe", AppWinStyle.NormalFocus)
                         End If
                     End If
                 Else
                     MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
                 End If
             Case 2
-                If Dir(My.Application.Info.DirectoryPath & IIf(Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
+                If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
                     CopyFile()
                 Else
                     MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
