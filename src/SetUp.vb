@@ -193,8 +193,8 @@ CopyExi:
         End Select
         On Error GoTo 0
         Exit Sub
-' Errors end the click without a message.
 ErrTra:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "ΠΡΟΣΟΧΗ")
     End Sub
     Private Sub LblMouseEnter(sender As Object, e As EventArgs) Handles Lbl0.MouseEnter, Lbl1.MouseEnter, Lbl2.MouseEnter, Lbl3.MouseEnter
         ' The digit in the label name indexes the Lbl array filled in Load.

@@ -104,6 +104,9 @@ Public Class MenuTests
         LayInstaller("Entw")
         Assert.Empty(Click(menu.Lbl0, {}))
         Assert.Equal(1, InstallerRuns("Entw"))
+        ' An installer that fails to start is reported.
+        File.WriteAllText(Path.Combine(Folder, "Entw", "SetUp.exe"), "not a program")
+        Assert.Single(Click(menu.Lbl0, {"OK"}))
     End Sub
 
     <Fact>
