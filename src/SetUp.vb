@@ -18,9 +18,8 @@ Public Class SetUp
     Private Lbl() As Label
 
     Private Sub SetUp_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        Dim KeyCode As Short = eventArgs.KeyCode
         ' End stops the process at once, without running form closing events.
-        If KeyCode = System.Windows.Forms.Keys.Escape Then End
+        If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then End
     End Sub
     Private Sub SetUp_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' Centres the form on the primary screen. The halves are rounded to whole pixels on
