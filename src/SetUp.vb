@@ -85,7 +85,7 @@ FClos:      On Error GoTo 0
 
         On Error GoTo ErrTra
         ' The hit bands start at 60, 84, 108 and 132, which are 24 apart like the label rows.
-        If X >= 3 And X <= 3 + Lbl0.Width And Y >= 4 * 15 And Y <= 4 * 15 + Lbl0.Height Then
+        If X >= 3 And X <= 3 + Lbl0.Width And Y >= 60 And Y <= 60 + Lbl0.Height Then
             If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe") <> "" Then
                 Shell(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Entw\SetUp.exe", AppWinStyle.NormalFocus)
             Else
@@ -106,7 +106,7 @@ FClos:      On Error GoTo 0
             Else
                 MsgBox("Η εγκατάσταση δεν μπορεί να εκτελεστεί.", MsgBoxStyle.Information, "ΠΡΟΣΟΧΗ")
             End If
-        ElseIf X >= 3 And X <= 3 + Lbl2.Width And Y >= 108 And Y <= 108 + Lbl0.Height Then
+        ElseIf X >= 3 And X <= 3 + Lbl2.Width And Y >= 108 And Y <= 108 + Lbl2.Height Then
             If Dir(My.Application.Info.DirectoryPath & IIf(Strings.Right(Trim(My.Application.Info.DirectoryPath), 1) = "\", "", "\") & "Appl.Bt") <> "" Then
                 CopyFile()
             Else
@@ -141,7 +141,7 @@ CopyExi:
     Private Sub SetUp_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Dim X As Single = eventArgs.X
         Dim Y As Single = eventArgs.Y
-        If X >= 3 And X <= 3 + Lbl0.Width And Y >= 4 * 15 And Y <= 4 * 15 + Lbl0.Height Then
+        If X >= 3 And X <= 3 + Lbl0.Width And Y >= 60 And Y <= 60 + Lbl0.Height Then
             ' Only the label under the pointer is set bold. Outside all bands, all four labels
             ' return to regular.
             Lbl0.Font = New Font("Tahoma", 12, FontStyle.Bold)
